@@ -55,7 +55,7 @@ Public Class Laden
             Try
 
 
-                Dim url As String = "https://raw.githubusercontent.com/ZenneVan/MinecraftREAL/master/BetterPvP_1.11.4_Forge_1.7.10.jar"
+                Dim url As String = My.Settings.Server & "BetterPvP_1.11.4_Forge_1.7.10.jar"
                 Dim destination As String = My.Settings.AppData & "\Mods\BetterPvP_1.11.4_Forge_1.7.10.jar"
 
                 ' Returns as soon as the transfer is queued. Because it is called on the UI
@@ -79,7 +79,7 @@ Public Class Laden
             Try
 
 
-                Dim url As String = "https://raw.githubusercontent.com/ZenneVan/MinecraftREAL/master/CodeChickenCore-1.7.10-1.0.7.47-universal.jar"
+                Dim url As String = My.Settings.Server & "CodeChickenCore-1.7.10-1.0.7.47-universal.jar"
                 Dim destination As String = My.Settings.AppData & "\Mods\CodeChickenCore-1.7.10-1.0.7.47-universal.jar"
 
                 w2.DownloadFileAsync(New Uri(url), destination)
@@ -92,7 +92,7 @@ Public Class Laden
         Try
 
 
-            Dim url As String = "https://raw.githubusercontent.com/ZenneVan/MinecraftREAL/master/CyanosLootableBodies-1.7.10-backport_1.3.7.jar"
+            Dim url As String = My.Settings.Server & "CyanosLootableBodies-1.7.10-backport_1.3.7.jar"
             Dim destination As String = My.Settings.AppData & "\Mods\CyanosLootableBodies-1.7.10-backport_1.3.7.jar"
 
             w3.DownloadFileAsync(New Uri(url), destination)
@@ -107,7 +107,7 @@ Public Class Laden
 
             ' Uri escapes the spaces in the file name as %20 in the request. The local file keeps
             ' its spaces.
-            Dim url As String = "https://raw.githubusercontent.com/ZenneVan/MinecraftREAL/master/Flans Mod-1.7.10-4.10.0.jar"
+            Dim url As String = My.Settings.Server & "Flans Mod-1.7.10-4.10.0.jar"
             Dim destination As String = My.Settings.AppData & "\Mods\Flans Mod-1.7.10-4.10.0.jar"
 
             w4.DownloadFileAsync(New Uri(url), destination)
@@ -120,7 +120,7 @@ Public Class Laden
         Try
 
 
-            Dim url As String = "https://raw.githubusercontent.com/ZenneVan/MinecraftREAL/master/Modern Warfare-Content Pack-1.7.10-4.10.0.jar"
+            Dim url As String = My.Settings.Server & "Modern Warfare-Content Pack-1.7.10-4.10.0.jar"
             Dim destination As String = My.Settings.AppData & "\Flan\Modern Warfare-Content Pack-1.7.10-4.10.0.jar"
 
             w5.DownloadFileAsync(New Uri(url), destination)
@@ -132,7 +132,7 @@ Public Class Laden
         If HS.CheckBox2.Checked = True Then
             Try
 
-                Dim url As String = "https://raw.githubusercontent.com/ZenneVan/MinecraftREAL/master/NotEnoughItems-1.7.10-1.0.5.120-universal.jar"
+                Dim url As String = My.Settings.Server & "NotEnoughItems-1.7.10-1.0.5.120-universal.jar"
                 Dim destination As String = My.Settings.AppData & "\Mods\NotEnoughItems-1.7.10-1.0.5.120-universal.jar"
 
                 w6.DownloadFileAsync(New Uri(url), destination)
@@ -145,7 +145,7 @@ Public Class Laden
         If HS.CheckBox4.Checked = True Then
             Try
 
-                Dim url As String = "https://raw.githubusercontent.com/ZenneVan/MinecraftREAL/master/OptiFine_1.7.10_HD_U_D6.jar"
+                Dim url As String = My.Settings.Server & "OptiFine_1.7.10_HD_U_D6.jar"
                 Dim destination As String = My.Settings.AppData & "\Mods\OptiFine_1.7.10_HD_U_D6.jar"
 
                 w7.DownloadFileAsync(New Uri(url), destination)
@@ -158,7 +158,7 @@ Public Class Laden
         Try
 
 
-            Dim url As String = "https://raw.githubusercontent.com/ZenneVan/MinecraftREAL/master/Simple Parts-Content Pack-1.7.10-4.10.0.jar"
+            Dim url As String = My.Settings.Server & "Simple Parts-Content Pack-1.7.10-4.10.0.jar"
             Dim destination As String = My.Settings.AppData & "\Flan\Simple Parts-Content Pack-1.7.10-4.10.0.jar"
 
             w8.DownloadFileAsync(New Uri(url), destination)
@@ -171,7 +171,7 @@ Public Class Laden
         Try
 
 
-            Dim url As String = "https://raw.githubusercontent.com/ZenneVan/MinecraftREAL/master/WW2-Content Pack-1.7.10-4.10.0.jar"
+            Dim url As String = My.Settings.Server & "WW2-Content Pack-1.7.10-4.10.0.jar"
             Dim destination As String = My.Settings.AppData & "\Flan\WW2-Content Pack-1.7.10-4.10.0.jar"
 
             w9.DownloadFileAsync(New Uri(url), destination)
@@ -184,7 +184,7 @@ Public Class Laden
         Try
 
 
-            Dim url As String = "https://raw.githubusercontent.com/ZenneVan/MinecraftREAL/master/appliedenergistics2-rv2-stable-10.jar"
+            Dim url As String = My.Settings.Server & "appliedenergistics2-rv2-stable-10.jar"
             Dim destination As String = My.Settings.AppData & "\Mods\appliedenergistics2-rv2-stable-10.jar"
 
             w10.DownloadFileAsync(New Uri(url), destination)
@@ -197,7 +197,7 @@ Public Class Laden
         Try
 
 
-            Dim url As String = "https://raw.githubusercontent.com/ZenneVan/MinecraftREAL/master/backpack-2.0.1-1.7.x.jar"
+            Dim url As String = My.Settings.Server & "backpack-2.0.1-1.7.x.jar"
             Dim destination As String = My.Settings.AppData & "\Mods\backpack-2.0.1-1.7.x.jar"
 
             w11.DownloadFileAsync(New Uri(url), destination)
@@ -210,7 +210,7 @@ Public Class Laden
         Try
 
 
-            Dim url As String = "https://raw.githubusercontent.com/ZenneVan/MinecraftREAL/master/EnchantingPlus-1.7.10-3.0.2-d.jar"
+            Dim url As String = My.Settings.Server & "EnchantingPlus-1.7.10-3.0.2-d.jar"
             Dim destination As String = My.Settings.AppData & "\Mods\EnchantingPlus-1.7.10-3.0.2-d.jar"
 
             w12.DownloadFileAsync(New Uri(url), destination)
