@@ -61,9 +61,10 @@ Public Class Laden
                 ' Returns as soon as the transfer is queued. Because it is called on the UI
                 ' thread, its progress and completion events come back on that thread, which is
                 ' why the handlers can set controls directly.
-                w1.DownloadFileAsync(New Uri(url), destination)
+                w1.DownloadFileAsync(New Uri(url), destination, destination)
                 ' Runs as soon as the download starts. An error during the transfer itself arrives
-                ' later in e.Error of the completed event and never reaches either counter.
+                ' later in e.Error of the completed event and never reaches either counter; the
+                ' destination, passed on as the user state, tells that event which file to remove.
                 Erfolgreich = Erfolgreich + 1
             Catch ex As Exception
                 Fehlgeschlagen = Fehlgeschlagen + 1
@@ -82,7 +83,7 @@ Public Class Laden
                 Dim url As String = My.Settings.Server & "CodeChickenCore-1.7.10-1.0.7.47-universal.jar"
                 Dim destination As String = My.Settings.AppData & "\Mods\CodeChickenCore-1.7.10-1.0.7.47-universal.jar"
 
-                w2.DownloadFileAsync(New Uri(url), destination)
+                w2.DownloadFileAsync(New Uri(url), destination, destination)
                 Erfolgreich = Erfolgreich + 1
             Catch ex As Exception
                 Fehlgeschlagen = Fehlgeschlagen + 1
@@ -95,7 +96,7 @@ Public Class Laden
             Dim url As String = My.Settings.Server & "CyanosLootableBodies-1.7.10-backport_1.3.7.jar"
             Dim destination As String = My.Settings.AppData & "\Mods\CyanosLootableBodies-1.7.10-backport_1.3.7.jar"
 
-            w3.DownloadFileAsync(New Uri(url), destination)
+            w3.DownloadFileAsync(New Uri(url), destination, destination)
             Erfolgreich = Erfolgreich + 1
         Catch ex As Exception
             Fehlgeschlagen = Fehlgeschlagen + 1
@@ -110,7 +111,7 @@ Public Class Laden
             Dim url As String = My.Settings.Server & "Flans Mod-1.7.10-4.10.0.jar"
             Dim destination As String = My.Settings.AppData & "\Mods\Flans Mod-1.7.10-4.10.0.jar"
 
-            w4.DownloadFileAsync(New Uri(url), destination)
+            w4.DownloadFileAsync(New Uri(url), destination, destination)
             Erfolgreich = Erfolgreich + 1
         Catch ex As Exception
             Fehlgeschlagen = Fehlgeschlagen + 1
@@ -123,7 +124,7 @@ Public Class Laden
             Dim url As String = My.Settings.Server & "Modern Warfare-Content Pack-1.7.10-4.10.0.jar"
             Dim destination As String = My.Settings.AppData & "\Flan\Modern Warfare-Content Pack-1.7.10-4.10.0.jar"
 
-            w5.DownloadFileAsync(New Uri(url), destination)
+            w5.DownloadFileAsync(New Uri(url), destination, destination)
             Erfolgreich = Erfolgreich + 1
         Catch ex As Exception
             Fehlgeschlagen = Fehlgeschlagen + 1
@@ -135,7 +136,7 @@ Public Class Laden
                 Dim url As String = My.Settings.Server & "NotEnoughItems-1.7.10-1.0.5.120-universal.jar"
                 Dim destination As String = My.Settings.AppData & "\Mods\NotEnoughItems-1.7.10-1.0.5.120-universal.jar"
 
-                w6.DownloadFileAsync(New Uri(url), destination)
+                w6.DownloadFileAsync(New Uri(url), destination, destination)
                 Erfolgreich = Erfolgreich + 1
             Catch ex As Exception
                 Fehlgeschlagen = Fehlgeschlagen + 1
@@ -148,7 +149,7 @@ Public Class Laden
                 Dim url As String = My.Settings.Server & "OptiFine_1.7.10_HD_U_D6.jar"
                 Dim destination As String = My.Settings.AppData & "\Mods\OptiFine_1.7.10_HD_U_D6.jar"
 
-                w7.DownloadFileAsync(New Uri(url), destination)
+                w7.DownloadFileAsync(New Uri(url), destination, destination)
                 Erfolgreich = Erfolgreich + 1
             Catch ex As Exception
                 Fehlgeschlagen = Fehlgeschlagen + 1
@@ -161,7 +162,7 @@ Public Class Laden
             Dim url As String = My.Settings.Server & "Simple Parts-Content Pack-1.7.10-4.10.0.jar"
             Dim destination As String = My.Settings.AppData & "\Flan\Simple Parts-Content Pack-1.7.10-4.10.0.jar"
 
-            w8.DownloadFileAsync(New Uri(url), destination)
+            w8.DownloadFileAsync(New Uri(url), destination, destination)
             Erfolgreich = Erfolgreich + 1
         Catch ex As Exception
             Fehlgeschlagen = Fehlgeschlagen + 1
@@ -174,7 +175,7 @@ Public Class Laden
             Dim url As String = My.Settings.Server & "WW2-Content Pack-1.7.10-4.10.0.jar"
             Dim destination As String = My.Settings.AppData & "\Flan\WW2-Content Pack-1.7.10-4.10.0.jar"
 
-            w9.DownloadFileAsync(New Uri(url), destination)
+            w9.DownloadFileAsync(New Uri(url), destination, destination)
             Erfolgreich = Erfolgreich + 1
         Catch ex As Exception
             Fehlgeschlagen = Fehlgeschlagen + 1
@@ -187,7 +188,7 @@ Public Class Laden
             Dim url As String = My.Settings.Server & "appliedenergistics2-rv2-stable-10.jar"
             Dim destination As String = My.Settings.AppData & "\Mods\appliedenergistics2-rv2-stable-10.jar"
 
-            w10.DownloadFileAsync(New Uri(url), destination)
+            w10.DownloadFileAsync(New Uri(url), destination, destination)
             Erfolgreich = Erfolgreich + 1
         Catch ex As Exception
             Fehlgeschlagen = Fehlgeschlagen + 1
@@ -200,7 +201,7 @@ Public Class Laden
             Dim url As String = My.Settings.Server & "backpack-2.0.1-1.7.x.jar"
             Dim destination As String = My.Settings.AppData & "\Mods\backpack-2.0.1-1.7.x.jar"
 
-            w11.DownloadFileAsync(New Uri(url), destination)
+            w11.DownloadFileAsync(New Uri(url), destination, destination)
             Erfolgreich = Erfolgreich + 1
         Catch ex As Exception
             Fehlgeschlagen = Fehlgeschlagen + 1
@@ -213,7 +214,7 @@ Public Class Laden
             Dim url As String = My.Settings.Server & "EnchantingPlus-1.7.10-3.0.2-d.jar"
             Dim destination As String = My.Settings.AppData & "\Mods\EnchantingPlus-1.7.10-3.0.2-d.jar"
 
-            w12.DownloadFileAsync(New Uri(url), destination)
+            w12.DownloadFileAsync(New Uri(url), destination, destination)
             Erfolgreich = Erfolgreich + 1
         Catch ex As Exception
             Fehlgeschlagen = Fehlgeschlagen + 1
@@ -225,11 +226,22 @@ Public Class Laden
     End Sub
 
     ''' <summary>
+    ''' A transfer that failed leaves an empty or broken file behind, which the game would load as a
+    ''' mod: remove it and show the error like the ones raised when a download is started.
+    ''' </summary>
+    Private Sub RemoveFailedDownload(e As AsyncCompletedEventArgs)
+        If e.Error Is Nothing Then Return
+        IO.File.Delete(e.UserState)
+        Label2.Text = "Fehler beim Installieren!! FEhler: '" & e.Error.Message & "'"
+    End Sub
+
+    ''' <summary>
     ''' All clients share one progress bar, so each completion sets it back to 0 even while other
     ''' downloads are still running.
     ''' </summary>
     Private Sub w1_DownloadFileCompleted(sender As Object, e As System.ComponentModel.AsyncCompletedEventArgs) Handles w1.DownloadFileCompleted
 
+        RemoveFailedDownload(e)
         ProgressBar1.Value = 0
         Me.Refresh()
     End Sub
@@ -242,6 +254,7 @@ Public Class Laden
     End Sub
     Private Sub w2_DownloadFileCompleted(sender As Object, e As System.ComponentModel.AsyncCompletedEventArgs) Handles w2.DownloadFileCompleted
 
+        RemoveFailedDownload(e)
         ProgressBar1.Value = 0
         Me.Refresh()
     End Sub
@@ -252,6 +265,7 @@ Public Class Laden
     End Sub
 
     Private Sub w3_DownloadFileCompleted(sender As Object, e As System.ComponentModel.AsyncCompletedEventArgs) Handles w3.DownloadFileCompleted
+        RemoveFailedDownload(e)
         ProgressBar1.Value = 0
         Me.Refresh()
     End Sub
@@ -261,6 +275,7 @@ Public Class Laden
         Me.Refresh()
     End Sub
     Private Sub w4_DownloadFileCompleted(sender As Object, e As System.ComponentModel.AsyncCompletedEventArgs) Handles w4.DownloadFileCompleted
+        RemoveFailedDownload(e)
         ProgressBar1.Value = 0
         Me.Refresh()
     End Sub
@@ -270,6 +285,7 @@ Public Class Laden
         Me.Refresh()
     End Sub
     Private Sub w5_DownloadFileCompleted(sender As Object, e As System.ComponentModel.AsyncCompletedEventArgs) Handles w5.DownloadFileCompleted
+        RemoveFailedDownload(e)
         ProgressBar1.Value = 0
         Me.Refresh()
     End Sub
@@ -279,6 +295,7 @@ Public Class Laden
         Me.Refresh()
     End Sub
     Private Sub w6_DownloadFileCompleted(sender As Object, e As System.ComponentModel.AsyncCompletedEventArgs) Handles w6.DownloadFileCompleted
+        RemoveFailedDownload(e)
         ProgressBar1.Value = 0
         Me.Refresh()
     End Sub
@@ -288,6 +305,7 @@ Public Class Laden
         Me.Refresh()
     End Sub
     Private Sub w7_DownloadFileCompleted(sender As Object, e As System.ComponentModel.AsyncCompletedEventArgs) Handles w7.DownloadFileCompleted
+        RemoveFailedDownload(e)
         ProgressBar1.Value = 0
         Me.Refresh()
     End Sub
@@ -297,6 +315,7 @@ Public Class Laden
         Me.Refresh()
     End Sub
     Private Sub w8_DownloadFileCompleted(sender As Object, e As System.ComponentModel.AsyncCompletedEventArgs) Handles w8.DownloadFileCompleted
+        RemoveFailedDownload(e)
         ProgressBar1.Value = 0
         Me.Refresh()
     End Sub
@@ -306,6 +325,7 @@ Public Class Laden
         Me.Refresh()
     End Sub
     Private Sub w9_DownloadFileCompleted(sender As Object, e As System.ComponentModel.AsyncCompletedEventArgs) Handles w9.DownloadFileCompleted
+        RemoveFailedDownload(e)
         ProgressBar1.Value = 0
         Me.Refresh()
     End Sub
@@ -315,6 +335,7 @@ Public Class Laden
         Me.Refresh()
     End Sub
     Private Sub w10_DownloadFileCompleted(sender As Object, e As System.ComponentModel.AsyncCompletedEventArgs) Handles w10.DownloadFileCompleted
+        RemoveFailedDownload(e)
         ProgressBar1.Value = 0
         Me.Refresh()
     End Sub
@@ -324,6 +345,7 @@ Public Class Laden
         Me.Refresh()
     End Sub
     Private Sub w11_DownloadFileCompleted(sender As Object, e As System.ComponentModel.AsyncCompletedEventArgs) Handles w11.DownloadFileCompleted
+        RemoveFailedDownload(e)
         ProgressBar1.Value = 0
         Me.Refresh()
     End Sub
@@ -338,6 +360,7 @@ Public Class Laden
     ''' started.
     ''' </summary>
     Private Sub w12_DownloadFileCompleted(sender As Object, e As System.ComponentModel.AsyncCompletedEventArgs) Handles w12.DownloadFileCompleted
+        RemoveFailedDownload(e)
         ProgressBar1.Value = 0
         ' The form closes first, so the message box appears after the installer window is gone.
         ' The counter fields can still be read here.

@@ -66,6 +66,26 @@ Public Class LadenTests
         Assert.Empty(Directory.GetFiles(appData, "*", SearchOption.AllDirectories))
     End Sub
 
+    <Fact>
+    Public Sub DownloadThatFailsLeavesNoBrokenFile()
+        Dim appData As String = NewFolder()
+        Dim left As Func(Of Boolean) = Function() Directory.GetFiles(appData, "*", SearchOption.AllDirectories).Length = 0
+
+        OnUiThread(Sub()
+                       Dim hs As HS = MinecraftREAL.My.MyProject.Forms.HS
+                       hs.Show()
+                       Settings.AppData = appData
+                       ' The stand-in answers 404 for every file under a folder it doesn't have.
+                       Settings.Server = "http://127.0.0.1:8765/fehlt/"
+                       hs.Button1.PerformClick()
+                       Dim laden As Laden = MinecraftREAL.My.MyProject.Forms.Laden
+                       PumpUntil(Function() laden.IsDisposed AndAlso left())
+                       hs.Close()
+                   End Sub)
+
+        Assert.Empty(Directory.GetFiles(appData, "*", SearchOption.AllDirectories))
+    End Sub
+
     Private Shared Function NewFolder() As String
         Return Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())).FullName
     End Function
