@@ -69,7 +69,7 @@ Public Class LadenTests
     <Fact>
     Public Sub DownloadThatFailsLeavesNoBrokenFile()
         Dim appData As String = NewFolder()
-        Dim left As Func(Of Boolean) = Function() Directory.GetFiles(appData, "*", SearchOption.AllDirectories).Length = 0
+        Dim noneLeft As Func(Of Boolean) = Function() Directory.GetFiles(appData, "*", SearchOption.AllDirectories).Length = 0
 
         OnUiThread(Sub()
                        Dim hs As HS = MinecraftREAL.My.MyProject.Forms.HS
@@ -79,7 +79,7 @@ Public Class LadenTests
                        Settings.Server = "http://127.0.0.1:8765/fehlt/"
                        hs.Button1.PerformClick()
                        Dim laden As Laden = MinecraftREAL.My.MyProject.Forms.Laden
-                       PumpUntil(Function() laden.IsDisposed AndAlso left())
+                       PumpUntil(Function() laden.IsDisposed AndAlso noneLeft())
                        hs.Close()
                    End Sub)
 
